@@ -8,11 +8,6 @@ Partial Public Class frmTrasmetti
 
 #Region "Variables"
 
-    ''' <summary>
-    ''' 121 and 31 are 0x79 and 0x1F, the bootloader's ACK and NAK bytes.
-    ''' </summary>
-    Private Const STM_ACK As Integer = 121
-    Private Const STM_NAK As Integer = 31
 
 #End Region
 

@@ -4,7 +4,6 @@ Partial Class frmTrasmetti
     Private WithEvents lblMicroprocessore As System.Windows.Forms.Label
     Private WithEvents lblProtezioneSTM As System.Windows.Forms.Label
 
-    Private Const DELAY_TIME As Integer = 110
 
     Private Sub frmTrasmetti_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

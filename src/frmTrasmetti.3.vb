@@ -8,18 +8,9 @@ Partial Public Class frmTrasmetti
 
 #Region "Dichiarazioni"
 
-    Private Const ERASE_TIME As Integer = 50
-    Private Const DELAY_TIME As Integer = 110
-    Private Const LOAD_LEN As Integer = 128
 
     ' Costanti di trasmissione uC ST7
-    Private Const STM_NAK As Integer = 31
 
-    Private Const DELAY_SHOW As Integer = 2000 'intervallo (millisecondi)
-    ''' <summary>
-    ''' Used as an attempt count in the erase wait, not as milliseconds.
-    ''' </summary>
-    Private Const DELAY_SEND As Integer = 30
 #End Region
 
 #Region "Sequenza Trasmissione"

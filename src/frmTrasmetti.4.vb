@@ -8,10 +8,6 @@ Partial Public Class frmTrasmetti
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
 #Region "Costanti REMPRO"
-    Private Const ERASE_TIME As Integer = 50
-    Private Const BOOT_LEN As Integer = 11008
-    Private Const DELAY_TIME As Integer = 110
-    Const LOAD_LEN As Integer = 128
 
 #End Region
 

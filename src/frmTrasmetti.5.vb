@@ -5,16 +5,6 @@ Partial Public Class frmTrasmetti
 #End Region
 
 
-    Const ERASE_TIME As Integer = 50
-    Const DELAY_TIME As Integer = 110
-    Const LOAD_LEN As Integer = 128
-    Const APPLI_START As Integer = &H10000
-    ''' <summary>
-    ''' These are the bootloader ACK (0x79) and NAK (0x1F) bytes.
-    ''' </summary>
-    Const STM_ACK As Integer = 121
-    Const STM_NAK As Integer = 31
-    Const DELAY_SHOW As Integer = 2000
 
     Function Load_Line(ByVal Address As Integer, ByVal Load_Len As Integer, ByVal Flg36109 As Boolean, ByVal FlgR8211 As Boolean) As Boolean
         Dim BAddress(3) As Byte
