@@ -22,3 +22,21 @@ Public Module Finestra
     End Function
 
 End Module
+
+''' <summary>Runs the program as its users do, in its own process.</summary>
+Public Module Programma
+
+    Public Function Avvia(ByVal Argomenti As String, Optional ByVal Cartella As String = Nothing) As Process
+        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CyriRia.exe") & """ " & Argomenti)
+        Info.UseShellExecute = False
+        Info.WorkingDirectory = If(Cartella, AppDomain.CurrentDomain.BaseDirectory)
+        Return Process.Start(Info)
+    End Function
+
+    Public Sub Xdotool(ByVal Argomenti As String)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", Argomenti) With {.UseShellExecute = False})
+            p.WaitForExit(30000)
+        End Using
+    End Sub
+
+End Module
