@@ -19,7 +19,7 @@ Public Class ApriTests
         Dim Filtro As String = Nothing
         Dim Scegli As New Timer With {.Interval = 300}
         AddHandler Scegli.Tick, Sub()
-                                    Dim Dialogo = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x IsNot f AndAlso x.Visible)
+                                    Dim Dialogo = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.Text = "Apri File")
                                     If Dialogo Is Nothing Then Return
                                     Scegli.Stop()
                                     Dim Elenchi = Tutti(Dialogo).OfType(Of ComboBox).Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()

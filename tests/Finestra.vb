@@ -3,8 +3,9 @@ Imports CyriRia
 ''' <summary>Opens frmTrasmetti as the program does, from saved settings, and reads its parts.</summary>
 Public Module Finestra
 
-    Public Function Apri(Optional ByVal Scheda As Integer = 12, Optional ByVal Porta As Integer = 0, Optional ByVal Lingua As Integer = 0) As frmTrasmetti
+    Public Function Apri(Optional ByVal Scheda As Integer = 12, Optional ByVal Porta As Integer = 0, Optional ByVal Lingua As Integer = 0, Optional ByVal NomeFile As String = "") As frmTrasmetti
         Dim Impostazioni = CyriRia.My.MySettings.Default
+        Impostazioni.DirectoryApri = NomeFile
         Impostazioni.Microprocessore = Scheda
         Impostazioni.PortaComPC = Porta
         Impostazioni.LinguaPC = Lingua
@@ -33,10 +34,43 @@ Public Module Programma
         Return Process.Start(Info)
     End Function
 
-    Public Sub Xdotool(ByVal Argomenti As String)
-        Using p = Process.Start(New ProcessStartInfo("xdotool", Argomenti) With {.UseShellExecute = False})
+    Public Function Xdotool(ByVal Argomenti As String) As String()
+        Using p = Process.Start(New ProcessStartInfo("xdotool", Argomenti) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim Uscita = p.StandardOutput.ReadToEnd()
             p.WaitForExit(30000)
+            Return Uscita.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
         End Using
-    End Sub
+    End Function
+
+End Module
+
+''' <summary>A transfer started from the window, as the user starts it.</summary>
+Public Module Trasmissione
+
+    ''' <summary>
+    ''' Clicks Trasmetti Programma and pumps the window, calling Durante on the way, until the
+    ''' result box comes; closes it and returns its message and title.
+    ''' </summary>
+    Public Function Trasmetti(ByVal f As frmTrasmetti, Optional ByVal Durante As Action = Nothing) As String()
+        Dim Risultato() As String = Nothing
+        Dim Sonda As New Timer With {.Interval = 50}
+        AddHandler Sonda.Tick, Sub()
+                                   If Durante IsNot Nothing Then Durante()
+                                   Dim Box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.GetType().Name.Contains("MessageBox"))
+                                   If Box Is Nothing Then Return
+                                   Sonda.Stop()
+                                   Risultato = {Variabili_Costanti.Messaggio, Variabili_Costanti.Titolo}
+                                   Box.Close()
+                               End Sub
+        Sonda.Start()
+        f.tsmTxProgramma.PerformClick()
+        Dim Limite = Now.AddMinutes(2)
+        Do Until Risultato IsNot Nothing AndAlso f.tsmTxProgramma.Enabled OrElse Now > Limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Sonda.Dispose()
+        Return Risultato
+    End Function
 
 End Module
