@@ -74,10 +74,10 @@ Partial Public Class frmTrasmetti
 
 
                 ComRS232.Write(LOAD_DATA, 0, CInt(DimPack + DimAddress / 2))
-                ' In this mode the board acknowledges with the character whose code is LOAD_LEN
-                ' (128), not with 0x06.
-                Stringa = AttesaRS232Stringa(Convert.ToChar(LOAD_LEN), True, TimeOutTx)
-                If Stringa.Contains(Convert.ToChar(LOAD_LEN)) = False Then
+                ' In this mode the board acknowledges with the byte LOAD_LEN (128), not with 0x06;
+                ' the port's ANSI encoding reads it as Chr(LOAD_LEN).
+                Stringa = AttesaRS232Stringa(Chr(LOAD_LEN), True, TimeOutTx)
+                If Stringa.Contains(Chr(LOAD_LEN)) = False Then
                     Return False
                 End If
             Else

@@ -121,10 +121,10 @@ Partial Public Class frmTrasmetti
                 Transmission_Error(ResourcesLang(308))
                 Exit Function
             End If
-            ' Step B sends character 80 and expects the character whose code is LOAD_LEN in the
-            ' reply.
-            Dim sData As String = Ker_Command(Convert.ToChar(80), True, Convert.ToChar(LOAD_LEN))
-            If sData.Contains(Convert.ToChar(LOAD_LEN)) Then Exit For
+            ' Step B sends character 80 and expects the byte LOAD_LEN (0x80) in the reply, which the
+            ' port's ANSI encoding reads as Chr(LOAD_LEN).
+            Dim sData As String = Ker_Command(Convert.ToChar(80), True, Chr(LOAD_LEN))
+            If sData.Contains(Chr(LOAD_LEN)) Then Exit For
         Next
 
         ' This pause between step B and step C is part of the sync timing. Shortening it changes
@@ -185,8 +185,9 @@ Partial Public Class frmTrasmetti
 #Region "Erase"
 
     ''' <summary>
-    ''' Returns True when the board answers with the LOAD_LEN character, and False on timeout or on
-    ''' any exception. It also returns True on cancel, which the caller catches through FlgAnnulla.
+    ''' Returns True when the board answers with the byte LOAD_LEN, read as Chr(LOAD_LEN), and False
+    ''' on timeout or on any exception. It also returns True on cancel, which the caller catches
+    ''' through FlgAnnulla.
     ''' </summary>
     Public Function R8_Erase_Flash() As Boolean
 
@@ -213,9 +214,9 @@ Partial Public Class frmTrasmetti
                     FlgOk = False
                     Exit For
                 End If
-                sRX = AttesaRS232Stringa(Convert.ToChar(LOAD_LEN), True, TimeOutTx)
+                sRX = AttesaRS232Stringa(Chr(LOAD_LEN), True, TimeOutTx)
 
-                If sRX.Contains(Convert.ToChar(LOAD_LEN)) Then
+                If sRX.Contains(Chr(LOAD_LEN)) Then
                     FlgOk = True
                     Exit For
                 Else

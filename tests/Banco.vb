@@ -52,7 +52,7 @@ Public Class Banco
                 Dati = Riga.Substring(4 + Cifre, Riga.Length - 6 - Cifre)
             End If
             For i = 0 To Dati.Length \ 2 - 1
-                Celle(Da + i) = Dati.Substring(2 * i, 2)
+                If Dati.Substring(2 * i, 2) <> "FF" Then Celle(Da + i) = Dati.Substring(2 * i, 2)
             Next
         Next
         Dim Righe As New List(Of String)

@@ -15,6 +15,8 @@ Public Module Finestra
         Dim f As New frmTrasmetti
         f.Show()
         Application.DoEvents()
+        ' The program's folder, which holds Boot\, is here the tests' folder, not the runner's.
+        Variabili_Costanti.WorkDirectory = AppDomain.CurrentDomain.BaseDirectory
         Return f
     End Function
 

@@ -1,7 +1,8 @@
 ' Stand-in for the boards on the serial line, which are devices that are not here. It opens the
 ' board's end of a socat pseudo-terminal pair and answers as the board's serial bootloader does, as
 ' far as the program sends and waits for. It keeps the flash contents and writes what was
-' programmed to a file, one line per run of addresses: "address bytes" in hex.
+' programmed to a file, one line per run of addresses: "address bytes" in hex, the erased 0xFF
+' bytes left out.
 '
 '   Scheda.exe <pty> <board> <output file>
 Module Scheda
@@ -22,7 +23,12 @@ Module Scheda
         Risposta = New FileStream(Percorso, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
         Uscita = Argomenti(2)
         Scrivi()
-        If Argomenti(1).StartsWith("STM") Then Stm32()
+        Select Case Argomenti(1)
+            Case "STM_100", "STM_200", "STM_300", "STM_400", "STM_700" : Stm32()
+            Case "M91" : M91()
+            Case "R8211" : R8211()
+            Case Else : Kernel(Argomenti(1))
+        End Select
     End Sub
 
     Private Function Leggi() As Byte
@@ -32,8 +38,11 @@ Module Scheda
                 If b >= 0 Then Return CByte(b)
             Catch ex As IOException
                 ' The program closed its end: wait for it to open it again; the end of the pair ends it.
-                If Not File.Exists(Percorso) Then End
-                Porta = New FileStream(Percorso, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+                Try
+                    Porta = New FileStream(Percorso, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+                Catch
+                    End
+                End Try
             End Try
             Threading.Thread.Sleep(20)
         Loop
@@ -61,9 +70,11 @@ Module Scheda
         File.WriteAllLines(Uscita, Righe)
     End Sub
 
+    ''' <summary>0xFF is the erased state: the flash keeps only the other bytes.</summary>
     Private Sub Programma(ByVal Indirizzo As Long, ByVal Dati As IList(Of Byte))
         For i As Integer = 0 To Dati.Count - 1
-            Flash(Indirizzo + i) = Dati(i)
+            Flash.Remove(Indirizzo + i)
+            If Dati(i) <> &HFF Then Flash(Indirizzo + i) = Dati(i)
         Next
         Scrivi()
     End Sub
@@ -71,6 +82,112 @@ Module Scheda
     Private Sub Cancella()
         Flash.Clear()
         Scrivi()
+    End Sub
+
+    Private Function LeggiN(ByVal N As Integer) As Byte()
+        Dim Dati(N - 1) As Byte
+        For i As Integer = 0 To N - 1
+            Dati(i) = Leggi()
+        Next
+        Return Dati
+    End Function
+
+    Private Function Numero(ByVal Dati As IEnumerable(Of Byte)) As Long
+        Return Dati.Aggregate(0L, Function(n, b) (n << 8) Or b)
+    End Function
+
+    ' ------------------------ 2134 ... 36109: boot loader, then the kernel ------------------------
+
+    Private Sub Kernel(ByVal Scheda As String)
+        ' Sincronizzazione: 0x00 answered with 0x00 until 0x55, answered with 0xAA.
+        Do
+            Dim b As Byte = Leggi()
+            If b = 0 Then Invia(0)
+            If b = &H55 Then Exit Do
+        Loop
+        Invia(&HAA)
+        ' The boot module: its length (high, low), then each byte echoed, and 0xAA after the last.
+        Dim Lunghezza As Integer = CInt(Numero(LeggiN(2)))
+        For i As Integer = 1 To Lunghezza
+            Invia(Leggi())
+        Next
+        Invia(&HAA)
+        ' The kernel takes blocks (S20 boards) or records (S19 boards), each answered with 6.
+        Dim S20 As Boolean = {"2134", "2145B", "2148A", "3672", "3687", "36109"}.Contains(Scheda)
+        Dim Indirizzo As Integer = If({"2134", "2145B", "2148A", "36109", "3048"}.Contains(Scheda), If(S20, 4, 3), 2)
+        Do
+            Dim Da As Long = Numero(LeggiN(Indirizzo))
+            Dim N As Integer = If(S20, If(Scheda = "2134", 32, 128), Leggi())
+            Programma(Da, LeggiN(N))
+            Invia(6)
+        Loop
+    End Sub
+
+    ' --------------------------- M91: SOH frames, then the loaded monitor ---------------------------
+
+    Private Sub M91()
+        Dim Ram As New Dictionary(Of Long, Byte)
+        ' Before the boot: 'V' answered with 'F'; SOH frames: command, 4 address bytes low first.
+        Do
+            Dim b As Byte = Leggi()
+            If b = Asc("V") Then Invia(Asc("F"))
+            If b <> 1 Then Continue Do
+            Dim Comando As Byte = Leggi()
+            Dim Da As Long = Numero(LeggiN(4).Reverse())
+            If Comando = 4 Then Exit Do
+            Dim N As Integer = CInt(Numero(LeggiN(2).Reverse()))
+            If Comando = 3 Then
+                Dim Dati = LeggiN(N)
+                For i As Integer = 0 To N - 1
+                    Ram(Da + i) = Dati(i)
+                Next
+            ElseIf Comando = 2 Then
+                Invia(Enumerable.Range(0, N).Select(Function(i) If(Ram.ContainsKey(Da + i), Ram(Da + i), CByte(&HFF))).ToArray())
+            End If
+        Loop
+        ' The loaded monitor.
+        Dim Testo As String = ""
+        Do
+            Dim c As Char = ChrW(Leggi())
+            Testo &= c
+            Select Case True
+                Case Testo.EndsWith("V") : Invia(Asc("F")) : Testo = ""
+                Case Testo.EndsWith("R" & vbCr), Testo.EndsWith("i" & vbCr) : Invia(Asc(">")) : Testo = ""
+                Case Testo.EndsWith("b") : Invia(Text.Encoding.ASCII.GetBytes("check")) : Testo = ""
+                Case Testo.EndsWith("c") : Cancella() : Invia(Text.Encoding.ASCII.GetBytes("OK")) : Testo = ""
+                Case Testo.EndsWith("n") : Invia(Text.Encoding.ASCII.GetBytes("data")) : Testo = ""
+                Case Testo.EndsWith("HEXDWL" & vbCr) : Invia(Text.Encoding.ASCII.GetBytes("HEXDWL")) : Exit Do
+            End Select
+        Loop
+        ' The download: "S2", the count, 3 address bytes, the data and the checksum, answered with 6
+        ' once stored; a record with a wrong checksum is refused.
+        Do
+            If Leggi() <> Asc("S") OrElse Leggi() <> Asc("2") Then Continue Do
+            Dim N As Byte = Leggi()
+            Dim Record = LeggiN(N)
+            If Record.Aggregate(N, Function(s, b) CByte((CInt(s) + b) And &HFF)) <> &HFF Then Invia(&H15) : Continue Do
+            Programma(Numero(Record.Take(3)), Record.Skip(3).Take(N - 4).ToArray())
+            Invia(6)
+        Loop
+    End Sub
+
+    ' ------------------------------------------- R8211 -------------------------------------------
+
+    Private Sub R8211()
+        Do
+            Select Case Leggi()
+                Case &HB0 : Invia(&HB0)
+                Case &H50 : Invia(&H80)            ' 'P': status, ready
+                Case &HFB : Invia(0)
+                Case &HF5 : LeggiN(4) : LeggiN(7)  ' ID: 3 address bytes, 7, 7 bytes
+                Case &HA7                          ' erase: 0xA7 0xD0
+                    If Leggi() = &HD0 Then Cancella() : Invia(&H80)
+                Case &H41                          ' 'A': a page, 2 address bytes and 128 bytes
+                    Dim Da As Long = Numero(LeggiN(2))
+                    Programma(Da, LeggiN(128))
+                    Invia(&H80)
+            End Select
+        Loop
     End Sub
 
     ' --------------------------------- STM32 system bootloader ---------------------------------

@@ -1,0 +1,49 @@
+Imports CyriRia
+
+''' <summary>The boards 2134 ... 36109, M91 and R8211 against the stand-in board.</summary>
+Public Class FamiglieTests
+
+    Private Shared Function Dato(ByVal Nome As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "dati", Nome)
+    End Function
+
+    <Theory>
+    <InlineData("2134", "prog.s19")>
+    <InlineData("3334", "prog.s19")>
+    <InlineData("M91", "prog.s2")>
+    <InlineData("R8211", "prog.s19")>
+    Public Sub RigaDiComandoProgrammaLaScheda(ByVal Scheda As String, ByVal NomeFile As String)
+        Using b As New Banco(Scheda)
+            File.Copy(Dato(NomeFile), Path.Combine(b.Cartella, NomeFile))
+            Using p = Avvia(Scheda.ToLower() & " 1 " & NomeFile, b.Cartella)
+                Assert.True(p.WaitForExit(90000))
+            End Using
+            Assert.Equal(Banco.Atteso(Dato(NomeFile)), b.Memoria())
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(0, "Scheda non connessa", "Errore")>
+    <InlineData(11, "Scheda non connessa", "Errore di Trasmissione")>
+    Public Sub NessunaSincronizzazione(ByVal Scheda As Integer, ByVal Messaggio As String, ByVal Titolo As String)
+        Using b As New Banco(Nothing)
+            Dim f = Apri(Scheda:=Scheda, NomeFile:=Dato("prog.s19"))
+            Assert.Equal({Messaggio, Titolo}, Trasmetti(f))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordRifiutatoDaM91()
+        Using b As New Banco("M91")
+            Dim Righe = File.ReadAllLines(Dato("prog.s2"))
+            Righe(2) = Righe(2).Substring(0, Righe(2).Length - 2) & "00"
+            File.WriteAllLines(Path.Combine(b.Cartella, "errato.s2"), Righe)
+            Dim f = Apri(Scheda:=10, NomeFile:=Path.Combine(b.Cartella, "errato.s2"))
+            Assert.Equal({"Record S2 non accettato", "Errore Trasmissione S2"}, Trasmetti(f))
+            Assert.Single(b.Memoria())
+            f.Close()
+        End Using
+    End Sub
+
+End Class
