@@ -3,25 +3,6 @@ Imports CyriRia
 ''' <summary>The boards 2134 ... 36109, M91 and R8211 against the stand-in board.</summary>
 Public Class FamiglieTests
 
-    Private Shared Function Dato(ByVal Nome As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "dati", Nome)
-    End Function
-
-    <Theory>
-    <InlineData("2134", "prog.s19")>
-    <InlineData("3334", "prog.s19")>
-    <InlineData("M91", "prog.s2")>
-    <InlineData("R8211", "prog.s19")>
-    Public Sub RigaDiComandoProgrammaLaScheda(ByVal Scheda As String, ByVal NomeFile As String)
-        Using b As New Banco(Scheda)
-            File.Copy(Dato(NomeFile), Path.Combine(b.Cartella, NomeFile))
-            Using p = Avvia(Scheda.ToLower() & " 1 " & NomeFile, b.Cartella)
-                Assert.True(p.WaitForExit(90000))
-            End Using
-            Assert.Equal(Banco.Atteso(Dato(NomeFile)), b.Memoria())
-        End Using
-    End Sub
-
     <Theory>
     <InlineData(0, "Scheda non connessa", "Errore")>
     <InlineData(11, "Scheda non connessa", "Errore di Trasmissione")>

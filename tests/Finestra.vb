@@ -20,6 +20,11 @@ Public Module Finestra
         Return f
     End Function
 
+    ''' <summary>A file of tests/dati.</summary>
+    Public Function Dato(ByVal Nome As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "dati", Nome)
+    End Function
+
     Public Function Parte(ByVal f As Form, ByVal Nome As String) As Object
         Return f.GetType().GetField("_" & Nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
     End Function

@@ -1,10 +1,6 @@
 Imports CyriRia
 
-Public Class StmTests
-
-    Private Shared Function Dato(ByVal Nome As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "dati", Nome)
-    End Function
+Public Class TrasmissioneTests
 
     ''' <summary>The unattended run: board, COM number and a file in the current folder.</summary>
     <Theory>
@@ -12,6 +8,10 @@ Public Class StmTests
     <InlineData("STM_200", "200", "prog.s2")>
     <InlineData("STM_400", "stm_400", "prog.s3")>
     <InlineData("STM_700", "700", "prog.hex")>
+    <InlineData("2134", "2134", "prog.s19")>
+    <InlineData("3334", "3334", "prog.s19")>
+    <InlineData("M91", "m91", "prog.s2")>
+    <InlineData("R8211", "r8211", "prog.s19")>
     Public Sub RigaDiComandoProgrammaLaScheda(ByVal Scheda As String, ByVal Argomento As String, ByVal NomeFile As String)
         Using b As New Banco(Scheda)
             File.Copy(Dato(NomeFile), Path.Combine(b.Cartella, NomeFile))
