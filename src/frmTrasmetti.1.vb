@@ -47,14 +47,8 @@ Partial Public Class frmTrasmetti
 
         If Not FlgAvvio Then
             Dim Protezione As Integer = cmbProtezioneSTM.SelectedIndex
-            Dim Voci As New List(Of String)
-            If VERSIONE_PROGRAMMA = 0 Then Voci.Add(ResourcesLang(1121))
-            Voci.Add("p = " & ResourcesLang(1122))
-            If VERSIONE_PROGRAMMA <> 2 Then
-                Voci.Add("u = " & ResourcesLang(1123))
-                Voci.Add("r = " & ResourcesLang(1127))
-            End If
-            For i As Integer = 0 To Voci.Count - 1
+            Dim Voci() As String = VociProtezione()
+            For i As Integer = 0 To Voci.Length - 1
                 cmbProtezioneSTM.Items(i) = Voci(i)
             Next
             cmbProtezioneSTM.SelectedIndex = Protezione

@@ -94,14 +94,7 @@ Partial Class frmTrasmetti
 
         ' The order of these entries fixes the indexes chosen from the command line below.
         cmbProtezioneSTM.Items.Clear()
-        If VERSIONE_PROGRAMMA = 0 Then
-            cmbProtezioneSTM.Items.Add(ResourcesLang(1121))
-        End If
-        cmbProtezioneSTM.Items.Add("p = " & ResourcesLang(1122))
-        If VERSIONE_PROGRAMMA <> 2 Then
-            cmbProtezioneSTM.Items.Add("u = " & ResourcesLang(1123))
-            cmbProtezioneSTM.Items.Add("r = " & ResourcesLang(1127))
-        End If
+        cmbProtezioneSTM.Items.AddRange(VociProtezione())
 
         lblNo.Text = "2 = " & ResourcesLang(1124)
 
@@ -237,6 +230,23 @@ Continua:
         End If
 
     End Sub
+    ''' <summary>
+    ''' The entries of the protection list in the current language, in the order that fixes their
+    ''' indexes.
+    ''' </summary>
+    Private Function VociProtezione() As String()
+        Dim Voci As New List(Of String)
+        If VERSIONE_PROGRAMMA = 0 Then
+            Voci.Add(ResourcesLang(1121))
+        End If
+        Voci.Add("p = " & ResourcesLang(1122))
+        If VERSIONE_PROGRAMMA <> 2 Then
+            Voci.Add("u = " & ResourcesLang(1123))
+            Voci.Add("r = " & ResourcesLang(1127))
+        End If
+        Return Voci.ToArray()
+    End Function
+
     Private Sub frmTrasmetti_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing waits for the transfer thread to end, so the window stays open until it
         ' finishes.
