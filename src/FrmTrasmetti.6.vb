@@ -16,7 +16,8 @@ Partial Public Class frmTrasmetti
     Public Function Hex_Load(ByVal LineARM As String, ByVal id As Long) As Boolean
 
         ' Selects on the two hex digits after the colon, which in Intel HEX is the record's byte
-        ' count. Count 0 sends nothing; count 2 is then split by the record type at offset 7.
+        ' count. Count 0 sends nothing; count 2 is then split by the record type at offset 7. A
+        ' start-address record (type 03 or 05) sends nothing either.
         Select Case Convert.ToByte(LineARM.Substring(1, 2), 16)
             Case 0 'Nessun tipo di riga - No match
 
@@ -41,6 +42,7 @@ Partial Public Class frmTrasmetti
                 End Select
 
             Case Else
+                If LineARM.Substring(7, 2) = "03" Or LineARM.Substring(7, 2) = "05" Then Return True
 
                 Dim Ls As String
                 ' Flg_Retry is declared above the label, so it survives each GoTo. One counter
