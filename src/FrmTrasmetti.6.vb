@@ -16,8 +16,9 @@ Partial Public Class frmTrasmetti
     Public Function Hex_Load(ByVal LineARM As String, ByVal id As Long) As Boolean
 
         ' Selects on the two hex digits after the colon, which in Intel HEX is the record's byte
-        ' count. Count 0 sends nothing; count 2 is then split by the record type at offset 7. A
-        ' start-address record (type 03 or 05) sends nothing either.
+        ' count. Count 0 sends nothing; count 2 is then split by the record type at offset 7, and
+        ' a 2-byte data record (type 00) goes on to the data branch. A start-address record (type
+        ' 03 or 05) sends nothing.
         Select Case Convert.ToByte(LineARM.Substring(1, 2), 16)
             Case 0 'Nessun tipo di riga - No match
 
@@ -25,6 +26,7 @@ Partial Public Class frmTrasmetti
             Case 2
                 Select Case Convert.ToByte(LineARM.Substring(7, 2), 16)
                     Case 0
+                        GoTo lbParatsxARM
                     Case 4
 
                         ' These are the upper 16 address bits. Sixteen doublings shift them left
@@ -114,10 +116,9 @@ lbParatsxARM:
                 Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
                 If FlgAnnulla Then Return False
 
-                ' Only an explicit NAK fails here, so an empty or timed-out reply is taken as
-                ' accepted. LoadLineS30ARM instead fails whenever the ACK is missing.
-                If Risp.Contains(Convert.ToChar(STM_NAK)) Then
-                    ' A NAK retry restarts from the command and resends the whole line. It needs
+                ' A reply without the ACK, a NAK or a timeout, fails here, as in LoadLineS30ARM.
+                If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
+                    ' A retry restarts from the command and resends the whole line. It needs
                     ' STM_100 and an id above 5.
                     If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
                         Flg_Retry += 1
@@ -155,7 +156,7 @@ lbParatsxARM:
                 Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
                 If FlgAnnulla Then Return False
 
-                If Risp.Contains(Convert.ToChar(STM_NAK)) Then
+                If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
                     If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
                         Flg_Retry += 1
                         GoTo lbParatsxARM
@@ -229,7 +230,7 @@ lbParatsxARM:
         Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
         If FlgAnnulla Then Return False
 
-        If Risp.Contains(Convert.ToChar(STM_NAK)) Then
+        If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
             If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
                 Flg_Retry += 1
                 GoTo lbParatsxARM
@@ -266,7 +267,7 @@ lbParatsxARM:
         Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
         If FlgAnnulla Then Return False
 
-        If Risp.Contains(Convert.ToChar(STM_NAK)) Then
+        If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
             If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
                 Flg_Retry += 1
                 GoTo lbParatsxARM
@@ -338,7 +339,7 @@ lbParatsxARM:
         Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
         If FlgAnnulla Then Return False
 
-        If Risp.Contains(Convert.ToChar(STM_NAK)) Then
+        If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
             If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
                 Flg_Retry += 1
                 GoTo lbParatsxARM
@@ -374,7 +375,7 @@ lbParatsxARM:
         Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
         If FlgAnnulla Then Return False
 
-        If Risp.Contains(Convert.ToChar(STM_NAK)) Then
+        If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
             If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
                 Flg_Retry += 1
                 GoTo lbParatsxARM
@@ -445,8 +446,7 @@ lbParatsxARM:
         Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
         If FlgAnnulla Then Return False
 
-        ' Unlike the other loaders, this requires an ACK in the reply, so a timeout fails as well
-        ' as a NAK.
+        ' The reply must hold an ACK, so a timeout fails as well as a NAK.
         If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
             If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
                 Flg_Retry += 1
@@ -671,7 +671,7 @@ lbParatsxARM:
             Return False
         End Try
 
-        Return True
+        Return Risp.Length >= ReadNum
 
     End Function
 

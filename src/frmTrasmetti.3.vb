@@ -270,8 +270,8 @@ Partial Public Class frmTrasmetti
             ComRS232.Encoding = System.Text.Encoding.Default
 
             ComRS232.DiscardInBuffer()  'Elimina eventuali caratteri in entrata
-            ComRS232.Write(Convert.ToChar(ElencoByte.Count \ 256))
-            ComRS232.Write(Convert.ToChar(ElencoByte.Count Mod 256))
+            ComRS232.Write(New Byte() {ElencoByte.Count \ 256}, 0, 1)
+            ComRS232.Write(New Byte() {ElencoByte.Count Mod 256}, 0, 1)
 
             System.Threading.Thread.Sleep(500)
 
@@ -282,8 +282,8 @@ Partial Public Class frmTrasmetti
 
             ComRS232.DiscardInBuffer()  'Elimina eventuali caratteri in entrata
 
-            ' Bytes go out through Write(Byte(), ...) so they are sent raw, not through the port
-            ' Encoding used for the length characters.
+            ' Bytes go out through Write(Byte(), ...), as the length bytes do, so they are sent raw,
+            ' not through the port Encoding.
             Dim ByteArray(0) As Byte
 
             Array.Resize(ByteArray, ElencoByte.Count)

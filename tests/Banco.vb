@@ -26,6 +26,29 @@ Public Class Banco
         Loop
     End Sub
 
+    ''' <summary>
+    ''' In place of the stand-in board: answers every byte with the bootloader's ACK up to the
+    ''' first byte of a Write Memory command (0x31), then answers nothing more, as a board that
+    ''' stops in the middle.
+    ''' </summary>
+    Public Sub AckFinoAllaScrittura()
+        Dim Lettura As New FileStream(Path.Combine(Cartella, "BOARD1"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+        Dim Scrittura As New FileStream(Path.Combine(Cartella, "BOARD1"), FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
+        Dim Scheda As New Threading.Thread(Sub()
+                                               Try
+                                                   Dim c As Integer
+                                                   Do Until c = &H31
+                                                       c = Lettura.ReadByte()
+                                                       Scrittura.WriteByte(&H79)
+                                                       Scrittura.Flush()
+                                                   Loop
+                                                   Lettura.CopyTo(Stream.Null)
+                                               Catch ex As IOException
+                                               End Try
+                                           End Sub) With {.IsBackground = True}
+        Scheda.Start()
+    End Sub
+
     Private Sub Avvia(ByVal Nome As String, ByVal Argomenti As String)
         Processi.Add(Process.Start(New ProcessStartInfo(Nome, Argomenti) With {.UseShellExecute = False, .WorkingDirectory = Cartella}))
     End Sub

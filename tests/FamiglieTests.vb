@@ -14,6 +14,20 @@ Public Class FamiglieTests
         End Using
     End Sub
 
+    ''' <summary>A boot module of 128 bytes: its length goes out as the bytes 0x00 0x80.</summary>
+    <Fact>
+    Public Sub BootDi128Byte()
+        Using b As New Banco("2134")
+            Dim f = Apri(Scheda:=0, NomeFile:=Dato("prog.s19"))
+            Directory.CreateDirectory(Path.Combine(b.Cartella, "Boot"))
+            File.WriteAllLines(Path.Combine(b.Cartella, "Boot", "2134.s19"), Enumerable.Range(0, 8).Select(Function(i) "S113" & (&HF780 + 16 * i).ToString("X4") & StrDup(32, "A") & "00"))
+            Variabili_Costanti.WorkDirectory = b.Cartella
+            Assert.Equal({"Operazione Completata", "Trasmissione Completata"}, Trasmetti(f))
+            Assert.Equal(Banco.Atteso(Dato("prog.s19")), b.Memoria())
+            f.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RecordRifiutatoDaM91()
         Using b As New Banco("M91")

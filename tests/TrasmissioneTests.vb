@@ -74,6 +74,26 @@ Public Class TrasmissioneTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A board that stops answering after the Write Memory command: the record (S1, S2, Intel
+    ''' HEX) is not taken as written.
+    ''' </summary>
+    <Theory>
+    <InlineData("prog.s19")>
+    <InlineData("prog.s2")>
+    <InlineData("prog.hex")>
+    Public Sub SchedaCheNonRispondeNonRiesce(ByVal NomeFile As String)
+        Using b As New Banco(Nothing)
+            b.AckFinoAllaScrittura()
+            ' The first data record and what comes before it.
+            File.WriteAllLines(Path.Combine(b.Cartella, NomeFile), File.ReadAllLines(Dato(NomeFile)).Take(2))
+            Dim f = Apri(Scheda:=13, NomeFile:=Path.Combine(b.Cartella, NomeFile))
+            f.cmbProtezioneSTM.SelectedIndex = 0
+            Assert.Equal({"Scheda non connessa", "Errore [A]"}, Trasmetti(f))
+            f.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AnnullaFermaLaTrasmissione()
         Using b As New Banco("STM_100")
