@@ -162,10 +162,10 @@ Partial Class frmTrasmetti
             ViewRit()
 
             ' OrElse stops at the first true test, so CInt only runs on text IsNumeric accepted;
-            ' zero and negative numbers are rejected.
+            ' zero, negative numbers and numbers past the port list are rejected.
             If Not IsNumeric(args(2)) OrElse _
                args(2) = String.Empty OrElse _
-               CInt(args(2)) <= 0 Then
+               CInt(args(2)) <= 0 OrElse CInt(args(2)) > tscPortaComPc.Items.Count Then
                 Titolo = ResourcesLang(112)
                 Messaggio = ResourcesLang(1120) & vbNewLine & args(2)
                 Stile = 2

@@ -401,6 +401,7 @@ Partial Public Class frmTrasmetti
                     End If
                     RispTO = AttesaRS232Integer(6, True, 1000)
                     If Not RispTO.Contains(Chr(6)) Then
+                        objPrintFile.Close()
                         Return False
                     End If
 
@@ -420,6 +421,7 @@ Partial Public Class frmTrasmetti
                     End If
                     RispTO = AttesaRS232Integer(6, True, 1000)
                     If Not RispTO.Contains(Chr(6)) Then
+                        objPrintFile.Close()
                         Return False
                     End If
 
@@ -679,6 +681,7 @@ Uscita:
             ' ricerca indirizzi minimo e massimo
             While objPrintFile.EndOfStream = False
                 FileLine = objPrintFile.ReadLine()
+                If FileLine = String.Empty Then Continue While
 
                 ' --------------------------  uC adattamento------------------------------------------
                 ' Riga file Versione3048 solo per 304x
@@ -732,6 +735,7 @@ Uscita:
 
             While objPrintFile.EndOfStream = False
                 FileLine = objPrintFile.ReadLine()
+                If FileLine = String.Empty Then Continue While
 
                 If FileLine.Substring(0, 2) = "S1" Then DimAddr = 4
                 If FileLine.Substring(0, 2) = "S2" Then DimAddr = 6

@@ -69,10 +69,10 @@ Partial Public Class frmTrasmetti
 
             End If
         Next
-        ' The result is always True, whatever the controller replied.
+        ' The result is True only when the "ok" reply to "menu" came.
         ComRS232.Close()
         'torna esito della trasmissione
-        Return True
+        Return lrstr.ToUpper.Contains(LRMENU)
 
     End Function
 
@@ -168,9 +168,9 @@ Partial Public Class frmTrasmetti
 
             End If
         Catch ex1 As Exception
+            TimerTesti.Enabled = False
             If MessageBox.Show(ex1.Message, ResourcesLang(RS.ERRORE), MessageBoxButtons.OK, MessageBoxIcon.Stop) = DialogResult.OK Then
                 Close()
-                TimerTesti.Enabled = False
             End If
         End Try
 
@@ -485,10 +485,9 @@ Partial Public Class frmTrasmetti
             If FlgAnnulla Then Return True
             ValByteTX = j
 
-            ' Only S2 lines are sent; other record types are skipped but still advance the
-            ' progress. A line shorter than two characters throws here, and the outer catch in
-            ' TxProgrammaFujitsu reports it as an error.
-            If FileArray.Item(j).Substring(0, 2) = "S2" Then
+            ' Only S2 lines are sent; other record types and empty lines are skipped but still
+            ' advance the progress.
+            If Strings.Left(FileArray.Item(j), 2) = "S2" Then
                 'Riempio il Buffer leggendo il data Field.
                 ReDim DatiS21(3)
                 DatiS21(0) = Convert.ToByte(FileArray.Item(j).Substring(2, 2), 16)

@@ -752,9 +752,9 @@ LabelOK:
             End If
             ValByteTX = I
             ' S0, S7, S8 and S9 records are skipped, and an unknown S record fails the load. Lines
-            ' starting with ':' are Intel hex. Lines starting with any other character are
-            ' ignored.
-            Select Case A_ElencoStringheS19(I).Substring(0, 1)
+            ' starting with ':' are Intel hex. Lines starting with any other character, and empty
+            ' lines, are ignored.
+            Select Case Strings.Left(A_ElencoStringheS19(I), 1)
                 Case "S"
                     Select Case A_ElencoStringheS19(I).Substring(0, 2)
                         Case "S0" 'Commento

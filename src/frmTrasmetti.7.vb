@@ -594,7 +594,7 @@ Partial Public Class frmTrasmetti
         Dim SelezionaETrova As OpenFileDialog = New OpenFileDialog()
 
         SelezionaETrova.Title = ResourcesLang(1)
-        SelezionaETrova.InitialDirectory = My.Settings.DirectoryApri
+        SelezionaETrova.InitialDirectory = If(My.Settings.DirectoryApri = String.Empty, String.Empty, IO.Path.GetDirectoryName(My.Settings.DirectoryApri))
 
         ' FilterIndex is one-based: 1 = S19, 2 = S20, 3 = both.
         SelezionaETrova.Filter = "File S19 (*.S19)|*.S19|" & _
