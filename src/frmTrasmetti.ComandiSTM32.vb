@@ -1,15 +1,9 @@
 Imports System.Threading
 Imports System.Text
-Imports CyriRia.Utility
 Imports CyriRia.Variabili_Costanti
 
 Partial Public Class frmTrasmetti
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
-
-#Region "Variables"
-
-
-#End Region
 
     ' ********************************* ARM PROCEDURE *********************************
 

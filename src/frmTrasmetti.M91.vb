@@ -1,15 +1,9 @@
 Option Explicit On
-Imports System.Text
 Imports System.Threading
-Imports System.IO.Ports
 
 Partial Public Class frmTrasmetti
 
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
-
-#Region "Costanti REMPRO"
-
-#End Region
 
 
     Public Function SendMenu() As Boolean

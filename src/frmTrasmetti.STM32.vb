@@ -1,9 +1,6 @@
 Partial Public Class frmTrasmetti
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
-#Region "Variabili"
-#End Region
-
 
 
     Function Load_Line(ByVal Address As Integer, ByVal Load_Len As Integer, ByVal Flg36109 As Boolean, ByVal FlgR8211 As Boolean) As Boolean

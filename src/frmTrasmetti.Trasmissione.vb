@@ -1,17 +1,8 @@
-Imports System.Text
 Imports System.IO
 Imports System.Threading
 
 Partial Public Class frmTrasmetti
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
-
-
-#Region "Dichiarazioni"
-
-
-    ' Costanti di trasmissione uC ST7
-
-#End Region
 
 #Region "Sequenza Trasmissione"
 
