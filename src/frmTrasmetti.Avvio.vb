@@ -152,7 +152,7 @@ Partial Class frmTrasmetti
             ' transfer starts.
             If cmbMicroprocessori.SelectedIndex < 0 OrElse _
                (args(1) = String.Empty) Then
-                Titolo = ResourcesLang(112)
+                Titolo = ResourcesLang(RS.ERRORE)
                 Messaggio = ResourcesLang(1119) & vbNewLine & args(1).ToUpper
                 Stile = 2
                 frmMessage.ShowDialog()
@@ -166,7 +166,7 @@ Partial Class frmTrasmetti
             If Not IsNumeric(args(2)) OrElse _
                args(2) = String.Empty OrElse _
                CInt(args(2)) <= 0 OrElse CInt(args(2)) > tscPortaComPc.Items.Count Then
-                Titolo = ResourcesLang(112)
+                Titolo = ResourcesLang(RS.ERRORE)
                 Messaggio = ResourcesLang(1120) & vbNewLine & args(2)
                 Stile = 2
                 frmMessage.ShowDialog()
@@ -290,40 +290,40 @@ Continua:
             If Sincronizzazione() = False Then
                 Termina()
                 Messaggio = ResourcesLang(308)
-                Titolo = ResourcesLang(112)
+                Titolo = ResourcesLang(RS.ERRORE)
                 FlgOK = False
                 FlgClose = True
                 Return
             End If
 
             ' Controllo pressione "Annulla"
-            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(316))
+            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(RS.ANNULLATO))
 
             ' Settaggio Paginestart e Paginestop del dispositivo
             If Pausa_AA() = False Then
                 Termina()
                 Messaggio = ResourcesLang(310)
-                Titolo = ResourcesLang(112)
+                Titolo = ResourcesLang(RS.ERRORE)
                 FlgOK = False
                 FlgClose = True
                 Return
             End If
 
             ' Controllo pressione "Annulla"
-            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(316))
+            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(RS.ANNULLATO))
 
             ' Caricamento e Setting Link Parameter e ByteTotali.
             If Load_Boot() = False Then
                 Termina()
                 Messaggio = ResourcesLang(317)
-                Titolo = ResourcesLang(112)
+                Titolo = ResourcesLang(RS.ERRORE)
                 FlgOK = False
                 FlgClose = True
                 Return
             End If
 
             ' Controllo pressione "Annulla"
-            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(316))
+            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(RS.ANNULLATO))
 
             ' Stato Attivita
             LabelStato = ResourcesLang(311)
@@ -351,7 +351,7 @@ Continua:
                     If LoadFileS20(NomeFileBoot) = False Then
                         Termina()
                         Messaggio = ResourcesLang(313)
-                        Titolo = ResourcesLang(112)
+                        Titolo = ResourcesLang(RS.ERRORE)
                         FlgOK = False
                         FlgClose = True
                         Return
@@ -362,7 +362,7 @@ Continua:
                     If LoadFileS19(NomeFileBoot) = False Then
                         Termina()
                         Messaggio = ResourcesLang(313)
-                        Titolo = ResourcesLang(112)
+                        Titolo = ResourcesLang(RS.ERRORE)
                         FlgOK = False
                         FlgClose = True
                         Return
@@ -370,7 +370,7 @@ Continua:
             End Select
 
             ' Controllo pressione "Annulla"
-            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(316))
+            If FlgAnnulla Then Throw New System.ApplicationException(ResourcesLang(RS.ANNULLATO))
 
             LabelStato = ResourcesLang(312)
 
@@ -384,14 +384,14 @@ Continua:
             ' Cancelling lands here; this handler must stay before the generic one, since an
             ' ApplicationException is also an Exception.
             Termina()
-            Messaggio = ResourcesLang(316)
-            Titolo = ResourcesLang(191)
+            Messaggio = ResourcesLang(RS.ANNULLATO)
+            Titolo = ResourcesLang(RS.WARNING)
             FlgOK = False
             FlgClose = True
         Catch ex As System.Exception
             Termina()
             Messaggio = ex.Message
-            Titolo = ResourcesLang(112)
+            Titolo = ResourcesLang(RS.ERRORE)
             FlgOK = False
             FlgClose = True
         End Try

@@ -658,7 +658,7 @@ lbParatsxARM:
             Do
                 Risp += Variabili_Costanti.ComRS232.ReadExisting()
                 ' A cancel is raised as an exception, so the Catch below returns False.
-                If FlgAnnulla Then Throw New ApplicationException(Variabili_Costanti.ResourcesLang(316))
+                If FlgAnnulla Then Throw New ApplicationException(Variabili_Costanti.ResourcesLang(RS.ANNULLATO))
             Loop Until (Now.Ticks - StartTime >= 100000000) OrElse Risp.Length >= ReadNum
 
         Catch erroreRX As Exception

@@ -334,7 +334,7 @@ Partial Public Class frmTrasmetti
     End Function
 
     Function LoadBootFuji() As Boolean
-        Const max_rec As Integer = 11007
+        Const max_rec As Integer = BOOT_LEN - 1
         Dim i As Integer
         Dim j As Integer
         Dim hex As String = String.Empty
@@ -505,9 +505,9 @@ Partial Public Class frmTrasmetti
 
                 ' Each S2 record must be acknowledged with ACK (byte 6) before the next is sent.
                 ' On any other reply the error text is set here and the download stops.
-                risp = AttesaRS232Stringa(Convert.ToChar(CByte(6)), True, TimeOutTx)
+                risp = AttesaRS232Stringa(ASCII_ACK, True, TimeOutTx)
 
-                If Not risp.Contains(Convert.ToChar(CByte(6))) Then
+                If Not risp.Contains(ASCII_ACK) Then
 
                     Messaggio = ResourcesLang(RS.S2ERR)
                     Titolo = ResourcesLang(RS.S2ERR2)

@@ -28,14 +28,14 @@ Partial Public Class frmTrasmetti
             End If
 
             'RESET e CANCELLAZIONE APPLICAZIONE
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316))
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
 
             LabelStato = ResourcesLang(409)
             If Not R8_Erase_Flash() Then
                 Transmission_Error(ResourcesLang(415))
                 Exit Sub
             End If
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316))
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
 
             'INVIO APPLICAZIONE
             LabelStato = ResourcesLang(418)
@@ -44,7 +44,7 @@ Partial Public Class frmTrasmetti
                 Transmission_Error(ResourcesLang(324))
                 Exit Sub
             End If
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316))
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
 
 
             'FINE PROGRAMMAZIONE SISTEMA
@@ -65,15 +65,15 @@ Partial Public Class frmTrasmetti
 
         Catch ae As ApplicationException
             Termina()
-            Messaggio = ResourcesLang(316)
-            Titolo = ResourcesLang(191)
+            Messaggio = ResourcesLang(RS.ANNULLATO)
+            Titolo = ResourcesLang(RS.WARNING)
             FlgOK = False
             FlgClose = True
 
         Catch ex As Exception
             Termina()
             Messaggio = ex.Message
-            Titolo = ResourcesLang(112)
+            Titolo = ResourcesLang(RS.ERRORE)
             FlgOK = False
             FlgClose = True
 
@@ -381,14 +381,14 @@ Partial Public Class frmTrasmetti
                 sCMD = sCMD & System.DateTime.Now.Second.ToString.PadLeft(2, "0")
 
                 'COMANDO = LINECOSTO & CHECK
-                Comando = Convert.ToChar(&H2) & sCMD & CalcolaCheck(sCMD) & Convert.ToChar(&H3)
+                Comando = ASCII_STX & sCMD & CalcolaCheck(sCMD) & ASCII_ETX
 
                 'INVIO COMANDO: DATORA
                 DatiRX = SendString(Comando)
 
                 ' Success means the reply contains STX, ACK, "06", ETX. Any other reply is
                 ' reported as a failure.
-                If DatiRX.Contains(Convert.ToChar(&H2) & Convert.ToChar(&H6) & "06" & Convert.ToChar(&H3)) Then
+                If DatiRX.Contains(ASCII_STX & ASCII_ACK & "06" & ASCII_ETX) Then
                     MessageBox.Show(ResourcesLang(375), ResourcesLang(54), _
                                           MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
@@ -735,7 +735,7 @@ Partial Public Class frmTrasmetti
             End Select
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message, ResourcesLang(112), _
+            MessageBox.Show(ex.Message, ResourcesLang(RS.ERRORE), _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
             AbiPulsantiTrasmissione(True)
         End Try

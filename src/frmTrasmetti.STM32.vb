@@ -82,8 +82,8 @@ Partial Public Class frmTrasmetti
                 'invia stringa al micro
                 ComRS232.Write(LOAD_DATA, 0, CInt(DimPack + DimAddress / 2))
                 'check if ACK or NAK
-                Stringa = AttesaRS232Stringa(Convert.ToChar(CByte(6)), True, TimeOutTx)
-                If Stringa.Contains(Convert.ToChar(CByte(6))) = False Then 'Errore nella trasmissione dati
+                Stringa = AttesaRS232Stringa(ASCII_ACK, True, TimeOutTx)
+                If Stringa.Contains(ASCII_ACK) = False Then 'Errore nella trasmissione dati
                     Return False
                 End If
             End If
@@ -127,8 +127,8 @@ Partial Public Class frmTrasmetti
                 End If
 
                 ComRS232.Write(BlankChar, 0, Num255)
-                Stringa = AttesaRS232Stringa(Convert.ToChar(CByte(6)), True, 500)
-                If Stringa.Contains(Convert.ToChar(CByte(6))) Then
+                Stringa = AttesaRS232Stringa(ASCII_ACK, True, 500)
+                If Stringa.Contains(ASCII_ACK) Then
                     Return True
                 End If
                 LabelStato = ResourcesLang(323) & " " & p.ToString & " sec."
@@ -181,13 +181,13 @@ Partial Public Class frmTrasmetti
                     If Messaggio = String.Empty Then
                         Messaggio = ResourcesLang(317) & " ERROR"
                     End If
-                    Chiudi_Errore(Messaggio, ResourcesLang(112) & " [A]")
+                    Chiudi_Errore(Messaggio, ResourcesLang(RS.ERRORE) & " [A]")
 
                     Exit Sub
                 End If
 
                 If FlgAnnulla Then
-                    Throw New ApplicationException(ResourcesLang(316))
+                    Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                 End If
 
                 ' Protezione 2 removes read then write protection, and protection 3 only reads
@@ -199,41 +199,41 @@ Partial Public Class frmTrasmetti
                         'Devo prima togliere la protezione in READ
                         LabelStato = ResourcesLang(1123) & " READ"
                         If Not Read_Unprotect() Then
-                            Chiudi_Errore(ResourcesLang(1123) & " : ERROR", ResourcesLang(112) & " [B]")
+                            Chiudi_Errore(ResourcesLang(1123) & " : ERROR", ResourcesLang(RS.ERRORE) & " [B]")
                             Exit Sub
                         End If
                         If FlgAnnulla Then
-                            Throw New ApplicationException(ResourcesLang(316))
+                            Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                         End If
                         'Send Command Reset
-                        Ker_Command("RESET", False, Convert.ToChar(CByte(6)))
+                        Ker_Command("RESET", False, ASCII_ACK)
                         System.Threading.Thread.Sleep(500)
                         Termina()
 
                         LabelStato = ResourcesLang(1126) & " ..."
                         'Tenta Riconnessione
                         If Not Esegui_Connect(Baud_Connect) Then
-                            Chiudi_Errore(ResourcesLang(317) & " ERROR", ResourcesLang(112) & " [C]")
+                            Chiudi_Errore(ResourcesLang(317) & " ERROR", ResourcesLang(RS.ERRORE) & " [C]")
                             Exit Sub
                         End If
                         If FlgAnnulla Then
-                            Throw New ApplicationException(ResourcesLang(316))
+                            Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                         End If
                         LabelStato = ResourcesLang(1123) & " WRITE"
                         'Rimuovo la proteazione dalla Write
                         If Not Write_Unprotect() Then
-                            Chiudi_Errore(ResourcesLang(1123) & " : ERROR", ResourcesLang(112) & " [D]")
+                            Chiudi_Errore(ResourcesLang(1123) & " : ERROR", ResourcesLang(RS.ERRORE) & " [D]")
                             Exit Sub
                         End If
                         If FlgAnnulla Then
-                            Throw New ApplicationException(ResourcesLang(316))
+                            Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                         End If
                         Termina()
 
                         LabelStato = ResourcesLang(1126) & " ..."
                         'Tenta Riconnessione
                         If Not Esegui_Connect(Baud_Connect) Then
-                            Chiudi_Errore(ResourcesLang(317) & " ERROR", ResourcesLang(112) & " [E]")
+                            Chiudi_Errore(ResourcesLang(317) & " ERROR", ResourcesLang(RS.ERRORE) & " [E]")
                             Exit Sub
                         End If
                         LabelStato = ResourcesLang(1125) & " ..."
@@ -243,7 +243,7 @@ Partial Public Class frmTrasmetti
                             Exit Sub
                         End If
                         If FlgAnnulla Then
-                            Throw New ApplicationException(ResourcesLang(316))
+                            Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                         End If
                         Termina()
                         Messaggio = ResourcesLang(1130)
@@ -257,7 +257,7 @@ Partial Public Class frmTrasmetti
                             Exit Sub
                         End If
                         If FlgAnnulla Then
-                            Throw New ApplicationException(ResourcesLang(316))
+                            Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                         End If
 
                         ' 0x8000000 is read in addition to Start_Addr, 16 bytes each.
@@ -268,7 +268,7 @@ Partial Public Class frmTrasmetti
                         End If
 
                         If FlgAnnulla Then
-                            Throw New ApplicationException(ResourcesLang(316))
+                            Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                         End If
                         Termina()
                         Messaggio = ResourcesLang(1129) & " !"
@@ -280,12 +280,12 @@ Partial Public Class frmTrasmetti
                 'Get ID and Version
 
                 If Not Get_Id_Version(1, &HFE, 1) Then
-                    Chiudi_Errore(ResourcesLang(320), ResourcesLang(112) & " [I]")
+                    Chiudi_Errore(ResourcesLang(320), ResourcesLang(RS.ERRORE) & " [I]")
                     Exit Sub
                 End If
 
                 If FlgAnnulla Then
-                    Throw New ApplicationException(ResourcesLang(316))
+                    Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                 End If
 
                 LabelStato = ResourcesLang(410)
@@ -343,9 +343,9 @@ Partial Public Class frmTrasmetti
                         Dim NumErrore As Integer = ErrorSTM
                         ErrorSTM = 0
                         If FlgAnnulla Then
-                            Throw New ApplicationException(ResourcesLang(316))
+                            Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
                         End If
-                        Chiudi_Errore(ResourcesLang(324) & vbNewLine & "Error Number : " & NumErrore.ToString, ResourcesLang(316))
+                        Chiudi_Errore(ResourcesLang(324) & vbNewLine & "Error Number : " & NumErrore.ToString, ResourcesLang(RS.ANNULLATO))
                         Exit Sub
                     End If
                 End If
@@ -357,17 +357,17 @@ Partial Public Class frmTrasmetti
                 ' Read protection is set after a successful load with a fresh connection, always
                 ' at 115200 baud.
                 If Not Esegui_Connect(115200) Then
-                    Chiudi_Errore(ResourcesLang(317) & " ERROR", ResourcesLang(112) & " [K]")
+                    Chiudi_Errore(ResourcesLang(317) & " ERROR", ResourcesLang(RS.ERRORE) & " [K]")
                     Exit Sub
                 End If
                 If Not Read_Protect() Then
-                    Chiudi_Errore(ResourcesLang(1122) & " : ERROR", ResourcesLang(112) & " [L]")
+                    Chiudi_Errore(ResourcesLang(1122) & " : ERROR", ResourcesLang(RS.ERRORE) & " [L]")
                     Exit Sub
                 End If
             End If
 
             If FlgAnnulla Then
-                Throw New ApplicationException(ResourcesLang(316))
+                Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
             End If
             LabelStato = ResourcesLang(312)
 
@@ -384,9 +384,9 @@ LabelOK:
             FlgOK = True
             FlgClose = True
         Catch exA As ApplicationException
-            Chiudi_Errore(ResourcesLang(316), ResourcesLang(191))
+            Chiudi_Errore(ResourcesLang(RS.ANNULLATO), ResourcesLang(RS.WARNING))
         Catch ex As Exception
-            Chiudi_Errore(ex.Message, ResourcesLang(112) & " [M]")
+            Chiudi_Errore(ex.Message, ResourcesLang(RS.ERRORE) & " [M]")
         End Try
     End Sub
 
@@ -406,14 +406,14 @@ LabelOK:
                 If Messaggio = String.Empty Then
                     Messaggio = ResourcesLang(308) 'Scheda non connessa
                 End If
-                Titolo = ResourcesLang(112)
+                Titolo = ResourcesLang(RS.ERRORE)
                 FlgOK = False
                 FlgClose = True
                 Return False
             End If
 
             If FlgAnnulla Then
-                Throw New ApplicationException(ResourcesLang(316))
+                Throw New ApplicationException(ResourcesLang(RS.ANNULLATO))
             End If
 
             'Send Get ID and Version

@@ -25,7 +25,7 @@ Partial Public Class frmTrasmetti
 
             ComRS232.ReadTimeout = 1000
 
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316)) 'Operazione Annullata dall''utente'
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
 
 
             ' Stale bytes must go, because the reply wait accepts the expected byte anywhere in
@@ -35,25 +35,25 @@ Partial Public Class frmTrasmetti
             ' ------------------------------------ chip ID ---------------------------------------------------------------
             sTmp = "00" & Comando.ToString
             ' The checksum covers "00" and the command, not STX or ETX.
-            sTmp = Chr(2) & sTmp & CalcolaCheck(sTmp) & Chr(3)
+            sTmp = ASCII_STX & sTmp & CalcolaCheck(sTmp) & ASCII_ETX
             ComRS232.Write(sTmp)
 
             ' controlla se il plc è entrato in Application, se sì aspetta <ACK>
             If Not AttesaRisposta(10, 6, sTmp, True, 315) Then
                 Termina()
                 Messaggio = ResourcesLang(317) 'Connessione non riuscita!'
-                Titolo = ResourcesLang(112) 'Errore
+                Titolo = ResourcesLang(RS.ERRORE) 'Errore
                 FlgOK = False
                 FlgClose = True
                 Exit Sub
             End If
 
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316)) 'Operazione Annullata dall''utente'
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
 
             LabelStato = "PLC OK !"
 
             LabelStato = ResourcesLang(318) 'Scambio Identificativo in corso...
-            sTmp = Chr(2)
+            sTmp = ASCII_STX
 
             ComRS232.DiscardInBuffer()
             ComRS232.Write(sTmp)
@@ -62,13 +62,13 @@ Partial Public Class frmTrasmetti
             If Not AttesaRisposta(10, 22, sTmp, True, 318) Then
                 Termina()
                 Messaggio = ResourcesLang(320) 'Errore Scambio Identificativo              ' Scambio Id Fallito
-                Titolo = ResourcesLang(112) 'Errore
+                Titolo = ResourcesLang(RS.ERRORE) 'Errore
                 FlgOK = False
                 FlgClose = True
                 Exit Sub
             End If
 
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316)) 'Operazione Annullata dall''utente'
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
 
             LabelStato = ResourcesLang(319) 'Cancellazione Memoria in Corso... 
             ' sTmp still holds the bare STX, so that is what gets resent while waiting for the
@@ -76,13 +76,13 @@ Partial Public Class frmTrasmetti
             If Not AttesaRisposta(DELAY_SEND, 6, sTmp, True, 319) Then
                 Termina()
                 Messaggio = ResourcesLang(405) 'Errore Cancellazione Memoria                   ' Cancellazione Memoria Fallita
-                Titolo = ResourcesLang(112) 'Errore
+                Titolo = ResourcesLang(RS.ERRORE) 'Errore
                 FlgOK = False
                 FlgClose = True
                 Exit Sub
             End If
 
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316)) 'Operazione Annullata dall''utente'
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
 
             LabelStato = ResourcesLang(321) 'Attesa Completamento Cancellazione...
             ' attesa Fine Erase
@@ -95,7 +95,7 @@ Partial Public Class frmTrasmetti
             If Not LoadFileS20(FileTx) Then
                 Termina()
                 Messaggio = ResourcesLang(407) 'Errore Trasmissione File                   
-                Titolo = ResourcesLang(112) 'Errore
+                Titolo = ResourcesLang(RS.ERRORE) 'Errore
                 FlgOK = False
                 FlgClose = True
                 Exit Sub
@@ -104,13 +104,13 @@ Partial Public Class frmTrasmetti
             If Not Load_End(32) Then
                 Termina()
                 Messaggio = ResourcesLang(407) 'Errore Trasmissione File                   
-                Titolo = ResourcesLang(112) 'Errore
+                Titolo = ResourcesLang(RS.ERRORE) 'Errore
                 FlgOK = False
                 FlgClose = True
                 Exit Sub
             End If
 
-            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316)) 'Operazione Annullata dall''utente'
+            If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
 
             ' caricamento e esecuzione logica
             If Comando.ToString = "SYS" And FlgLoadAppli Then
@@ -130,15 +130,15 @@ Partial Public Class frmTrasmetti
         Catch ex As ApplicationException
 
             Termina()
-            Messaggio = ResourcesLang(316) 'Operazione Annullata dall''utente
-            Titolo = ResourcesLang(191) 'ATTENZIONE
+            Messaggio = ResourcesLang(RS.ANNULLATO) 'Operazione Annullata dall''utente
+            Titolo = ResourcesLang(RS.WARNING) 'ATTENZIONE
             FlgOK = False
             FlgClose = True
         Catch ex As Exception
 
             Termina()
             Messaggio = ex.Message
-            Titolo = ResourcesLang(112) 'Errore
+            Titolo = ResourcesLang(RS.ERRORE) 'Errore
             FlgOK = False
             FlgClose = True
         End Try
@@ -391,7 +391,7 @@ Partial Public Class frmTrasmetti
                         ComRS232.Write(ByteArray, 0, Dimensione)
                     End If
                     RispTO = AttesaRS232Integer(6, True, 1000)
-                    If Not RispTO.Contains(Chr(6)) Then
+                    If Not RispTO.Contains(ASCII_ACK) Then
                         objPrintFile.Close()
                         Return False
                     End If
@@ -411,7 +411,7 @@ Partial Public Class frmTrasmetti
                         ComRS232.Write(ByteArray, 0, Dimensione)
                     End If
                     RispTO = AttesaRS232Integer(6, True, 1000)
-                    If Not RispTO.Contains(Chr(6)) Then
+                    If Not RispTO.Contains(ASCII_ACK) Then
                         objPrintFile.Close()
                         Return False
                     End If
@@ -469,7 +469,7 @@ Partial Public Class frmTrasmetti
     Public Sub Transmission_Error(ByVal Message_Error As String)
 
         If Message_Error <> String.Empty Then LabelStato = Message_Error
-        Ker_Command("RESET", False, Chr(6))
+        Ker_Command("RESET", False, ASCII_ACK)
         Thread.Sleep(500)
         Termina()
 
@@ -541,7 +541,7 @@ Partial Public Class frmTrasmetti
             Do
                 Check += ComRS232.ReadExisting
 
-                If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316)) 'Operazione Annullata dall''utente'
+                If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
 
             Loop While (Now.Ticks - a < TimeOutAttesa * 10000) AndAlso Not Check.Contains(CheckRisp)
 
@@ -581,7 +581,7 @@ Partial Public Class frmTrasmetti
                         GoTo Uscita
                     End If
                 Next
-                If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(316)) 'Operazione Annullata dall''utente'
+                If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
             Loop While ((Now.Ticks - a < TimeOutAttesa * 10000) AndAlso ((Check.Length <= 0) OrElse (Asc(Check.Substring(0, 1)) <> CheckRisp)))
 
         Catch ex As Exception
@@ -640,7 +640,7 @@ Uscita:
         Catch ex As Exception
             Termina()
             Messaggio = ex.Message
-            Titolo = ResourcesLang(112) ' ERRORE
+            Titolo = ResourcesLang(RS.ERRORE) ' ERRORE
             FlgOK = False
             FlgClose = True
 
@@ -749,7 +749,7 @@ Uscita:
             Termina()
             If objPrintFile IsNot Nothing Then objPrintFile.Close()
             Messaggio = ex.Message
-            Titolo = ResourcesLang(112) ' ERRORE
+            Titolo = ResourcesLang(RS.ERRORE) ' ERRORE
             FlgOK = False
             FlgClose = True
 
@@ -800,11 +800,11 @@ Uscita:
             Else
 
 
-                Comando = Chr(2) _
+                Comando = ASCII_STX _
                             & "00" _
                             & StrCommand _
                          & CalcolaCheck("00" & StrCommand) _
-                         & Chr(3)
+                         & ASCII_ETX
 
 
             End If
