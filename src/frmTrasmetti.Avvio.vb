@@ -23,8 +23,8 @@ Partial Class frmTrasmetti
             My.Settings.LinguaPC = 1
             My.Settings.Save()
         End If
-        tsmItaliano.Checked = If(My.Settings.LinguaPC = 0, True, False)
-        tsmInglese.Checked = If(My.Settings.LinguaPC = 1, True, False)
+        tsmItaliano.Checked = (My.Settings.LinguaPC = 0)
+        tsmInglese.Checked = (My.Settings.LinguaPC = 1)
 
         tsmPolacco.Enabled = False
         tsmPolacco.Visible = False

@@ -239,7 +239,7 @@ Partial Public Class frmTrasmetti
                 Exit Sub
             End If
 
-            If Not Ker_Command("HEXDWL" + System.Convert.ToChar(vbCr), True, "HEXDWL").Contains("HEXDWL") Then
+            If Not Ker_Command("HEXDWL" + vbCr, True, "HEXDWL").Contains("HEXDWL") Then
                 Transmission_Error(ResourcesLang(RS.NOHEXDWLCONDITION))
                 Exit Sub
             End If
@@ -319,7 +319,7 @@ Partial Public Class frmTrasmetti
                 Return False
             End If
 
-            If Ker_Command("V", True, System.Convert.ToChar(70)).Contains(System.Convert.ToChar(70)) Then
+            If Ker_Command("V", True, "F").Contains("F") Then
                 Exit For
             Else
                 ' After a failed attempt the port is closed and released. Reset_CPU then sets it
@@ -410,8 +410,8 @@ Partial Public Class frmTrasmetti
 
         If Not Ker_Command("V", True, "F").Contains("F") Then Return False 'se non risponde esce poiché non ha fatto il bootstrap del controllo
         If Not Ker_Command("V", True, "F").Contains("F") Then Return False 'se non risponde esce poiché non ha fatto il bootstrap del controllo
-        If Not Ker_Command("R" + System.Convert.ToChar(vbCr), True, ">").Contains(">") Then Return False
-        If Not Ker_Command("i" + System.Convert.ToChar(vbCr), True, ">").Contains(">") Then Return False
+        If Not Ker_Command("R" + vbCr, True, ">").Contains(">") Then Return False
+        If Not Ker_Command("i" + vbCr, True, ">").Contains(">") Then Return False
         ' The controller must answer "check" before the erase; the 1 s pause follows that answer.
         If Not Ker_Command("b", True, "check").Contains("check") Then Return False
         Thread.Sleep(1000)
@@ -461,7 +461,6 @@ Partial Public Class frmTrasmetti
         Dim pRecord As Integer      'punto record in S2
         Dim j As Integer
 
-        FileArray.Clear()
         pMinAddr = 0
         pMaxAddr = 0
 

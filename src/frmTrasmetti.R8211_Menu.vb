@@ -261,8 +261,6 @@ Partial Public Class frmTrasmetti
         If Not FileEsiste(NomeFileTx) Then
             Return False   'ESCE SE IL FILE NON ESISTE
         End If
-        ElencoByte = New Collections.Generic.List(Of Byte)
-        ElencoByte.Clear()
         ElencoByte = CreaListaFromFile(NomeFileTx)
 
         ValByteTX = 0
@@ -344,17 +342,17 @@ Partial Public Class frmTrasmetti
                 Dim DatiRX As String
                 Dim sCMD As String
                 Dim Comando As String
-                Dim BAUD As String
+                Dim BAUD As Integer
 
                 ' M91 boards talk at 115200 baud. All other boards use 19200.
                 If Micro = "M91" Then
-                    BAUD = "115200"
+                    BAUD = 115200
                 Else
-                    BAUD = "19200"
+                    BAUD = 19200
                 End If
 
 
-                SettingPort(Convert.ToInt32(BAUD))
+                SettingPort(BAUD)
 
                 sCMD = "00O"
 

@@ -23,7 +23,7 @@ Partial Public Class frmTrasmetti
         sTmp = sTmp.PadLeft(DimAddress, "0"c)
         For I = 0 To DimAddress - 1 Step 2
             ' The address bytes go big-endian, taken as hex digit pairs from the left.
-            BAddress(Convert.ToInt32(I / 2)) = Convert.ToByte(sTmp.Substring(I, 2), 16)
+            BAddress(I \ 2) = Convert.ToByte(sTmp.Substring(I, 2), 16)
         Next
         For I = 0 To Load_Len - 1
             If Flg36109 Then
@@ -48,29 +48,29 @@ Partial Public Class frmTrasmetti
 
             ' The packet is the address bytes followed by DimPack data bytes. For example, with an
             ' 8-digit address and DimPack 128, that is 4 + 128 = 132 bytes, which fills
-            ' LOAD_DATA(0..131). DimAddress / 2 is a Double, hence the conversions.
-            For J = 0 To Convert.ToInt32(DimPack + DimAddress / 2) - 1
-                If J < (DimAddress / 2) Then
+            ' LOAD_DATA(0..131).
+            For J = 0 To DimPack + DimAddress \ 2 - 1
+                If J < DimAddress \ 2 Then
                     LOAD_DATA(J) = BAddress(J)
                 Else
                     'load RAM image into RS-232 load buffer
                     If Flg36109 Then
-                        Index = Address + J - APPLI_START - DimAddress / 2
+                        Index = Address + J - APPLI_START - DimAddress \ 2
                     Else
-                        Index = Address + J - DimAddress / 2
+                        Index = Address + J - DimAddress \ 2
                     End If
-                    LOAD_DATA(J) = ElencoByte(Convert.ToInt32(Index))
+                    LOAD_DATA(J) = ElencoByte(Index)
                 End If
             Next J
 
             If FlgR8211 Then
                 'send command character 'P'
-                ComRS232.Write(Convert.ToChar(&H50))
+                ComRS232.Write("P")
                 'send command character 'A'
-                ComRS232.Write(Convert.ToChar(&H41))
+                ComRS232.Write("A")
 
 
-                ComRS232.Write(LOAD_DATA, 0, CInt(DimPack + DimAddress / 2))
+                ComRS232.Write(LOAD_DATA, 0, DimPack + DimAddress \ 2)
                 ' In this mode the board acknowledges with the byte LOAD_LEN (128), not with 0x06;
                 ' the port's ANSI encoding reads it as Chr(LOAD_LEN).
                 Stringa = AttesaRS232Stringa(Chr(LOAD_LEN), True, TimeOutTx)
@@ -80,7 +80,7 @@ Partial Public Class frmTrasmetti
             Else
 
                 'invia stringa al micro
-                ComRS232.Write(LOAD_DATA, 0, CInt(DimPack + DimAddress / 2))
+                ComRS232.Write(LOAD_DATA, 0, DimPack + DimAddress \ 2)
                 'check if ACK or NAK
                 Stringa = AttesaRS232Stringa(ASCII_ACK, True, TimeOutTx)
                 If Stringa.Contains(ASCII_ACK) = False Then 'Errore nella trasmissione dati
@@ -582,9 +582,7 @@ LabelOK:
         Char_Ext_Er_Blk(1) = &HFF
         Char_Ext_Er_Blk(2) = &H0
 
-        Dim A_chr() As Byte = Char_Ext_Er_Blk
-
-        ComRS232.Write(A_chr, 0, 3)
+        ComRS232.Write(Char_Ext_Er_Blk, 0, 3)
 
         For I As Integer = 1 To ERASE_TIME + 1
             Try
@@ -632,11 +630,10 @@ LabelOK:
             ' With TypeTx both bytes go out in one write; otherwise each byte is sent separately
             ' through SendDelayARM.
             If TypeTx Then
-                Dim ThreeChar() As Byte = {Char_1, Char_2}
-                Dim A_chr() As Byte = ThreeChar
-                ComRS232.Write(A_chr, 0, 2)
+                Dim DueChar() As Byte = {Char_1, Char_2}
+                ComRS232.Write(DueChar, 0, 2)
             Else
-                SendDelayARM((Convert.ToChar(Char_1)), 1)
+                SendDelayARM(Convert.ToChar(Char_1), 1)
                 SendDelayARM(Convert.ToChar(Char_2), 1)
             End If
         End If
@@ -666,15 +663,13 @@ LabelOK:
         GetId_Version(0) = Char_1
         GetId_Version(1) = Char_2
 
-        Dim A_chr() As Byte = GetId_Version
-
         Try
             ComRS232.DiscardInBuffer()
 
             ComRS232.ReadTimeout = 5000
 
             If ComRS232.IsOpen Then
-                ComRS232.Write(A_chr, 0, 2)
+                ComRS232.Write(GetId_Version, 0, 2)
             End If
 
             Do
@@ -690,7 +685,7 @@ LabelOK:
                     If NumStmAck = 1 Then
                         Stringa = String.Empty
                         If ComRS232.IsOpen Then 'Invio 0x00 0xFF
-                            ComRS232.Write(A_chr, 0, 2)
+                            ComRS232.Write(GetId_Version, 0, 2)
                         End If
                     Else
                         Return False
@@ -723,7 +718,6 @@ LabelOK:
     Function LoadFileARM() As Boolean
         Dim LoadFileS19 As New System.IO.StreamReader(NomeFileBoot, System.Text.Encoding.UTF8)
         Dim A_ElencoStringheS19 As New List(Of String)
-        A_ElencoStringheS19.Clear()
         pMinAddr = 0
         pMaxAddr = 0
 

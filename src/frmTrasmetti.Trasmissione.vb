@@ -245,8 +245,6 @@ Partial Public Class frmTrasmetti
     Private Function Load_Boot() As Boolean
 
         Dim Ris As String = String.Empty
-        ElencoByte = New List(Of Byte)
-        ElencoByte.Clear()
 
         LabelStato = ResourcesLang(311)
 
@@ -275,13 +273,7 @@ Partial Public Class frmTrasmetti
 
             ' Bytes go out through Write(Byte(), ...), as the length bytes do, so they are sent raw,
             ' not through the port Encoding.
-            Dim ByteArray(0) As Byte
-
-            Array.Resize(ByteArray, ElencoByte.Count)
-
-            For i As Integer = 0 To ElencoByte.Count - 1
-                ByteArray(i) = ElencoByte(i)
-            Next
+            Dim ByteArray() As Byte = ElencoByte.ToArray()
 
             For i = 0 To ElencoByte.Count - 1
 
@@ -289,8 +281,6 @@ Partial Public Class frmTrasmetti
                 If FlgAnnulla Then Return True
 
                 ValByteTX = i
-
-                Dim sTmp As String = String.Empty
 
                 If ComRS232.IsOpen Then
 
@@ -344,8 +334,6 @@ Partial Public Class frmTrasmetti
 
         If Not FileEsiste(NomeFileTx) Then Return False
 
-        ElencoByte = New List(Of Byte)
-        ElencoByte.Clear()
         ElencoByte = CreaListaFromFile(NomeFileTx)
 
         ValByteTX = 0
@@ -443,8 +431,6 @@ Partial Public Class frmTrasmetti
 
         If Not FileEsiste(NomeFileTx) Then Return False
 
-        ElencoByte = New List(Of Byte)
-        ElencoByte.Clear()
         ElencoByte = CreaListaFromFile(NomeFileTx)
 
         ValByteTX = 0
@@ -609,8 +595,6 @@ Uscita:
             pMinAddr = Integer.MaxValue
             pMaxAddr = 0
 
-            myArrayLista.Clear()
-
             If BootArray.Count > 0 Then
 
                 For i = 0 To BootArray.Count - 1
@@ -626,10 +610,7 @@ Uscita:
 
                         ' For an S1 line of 42 characters, j runs 8 to 38, giving 16 data bytes.
                         For j = 4 + DimAddr To BootArray(i).Length - 4 Step 2
-                            Dim Byte_R As Byte
-                            Byte_R = Convert.ToByte(BootArray(i).Substring(j, 2), 16)
-
-                            myArrayLista.Add(Byte_R)
+                            myArrayLista.Add(Convert.ToByte(BootArray(i).Substring(j, 2), 16))
                         Next
 
                     End If
@@ -666,7 +647,6 @@ Uscita:
             pMinAddr = Integer.MaxValue
             pMaxAddr = 0
 
-            myArrayLista.Clear()
             objPrintFile = New StreamReader(NomeFileTx, System.Text.Encoding.UTF8)
 
             ' ricerca indirizzi minimo e massimo
@@ -683,10 +663,7 @@ Uscita:
                     Dim Lunghezza As Integer = sTmp.Length
                     sTmp = sTmp.Substring(0, Lunghezza - 2) & "00"
 
-                    Dim temp As Integer = Convert.ToInt32(sTmp.Substring(2, 2), 16) + 1
-                    Dim result As String = Hex(temp)
-
-                    sTmp = "S2" & result.PadLeft(2, "0"c) & "00" & sTmp.Substring(4, Lunghezza - 4)
+                    sTmp = "S2" & Hex(Convert.ToInt32(sTmp.Substring(2, 2), 16) + 1).PadLeft(2, "0"c) & "00" & sTmp.Substring(4, Lunghezza - 4)
                     Lunghezza = Len(sTmp)
 
                     FileLine = sTmp.Substring(0, Lunghezza - 2) & CalcolaCheck(sTmp)
