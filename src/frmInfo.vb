@@ -5,17 +5,17 @@ Imports System.Reflection
 Public Class frmInfo
     Private Sub frmInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = Funzioni_Programma.SceltaIconaForm
-        Dim strAppDir As String
+        Dim ApplicationTitle As String
 
         ' An empty Title falls back to the assembly name without its extension.
         If My.Application.Info.Title <> "" Then
-            strAppDir = My.Application.Info.Title
+            ApplicationTitle = My.Application.Info.Title
         Else
-            strAppDir = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
+            ApplicationTitle = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
         End If
         ' The resource text becomes part of the format string, so any braces in it are read as
         ' placeholders.
-        Me.Text = String.Format(Variabili_Costanti.ResourcesLang(107) & " {0}", strAppDir)
+        Me.Text = String.Format(Variabili_Costanti.ResourcesLang(107) & " {0}", ApplicationTitle)
 
         ' Only 0 selects this edition, and any other value selects the Cylavio one. Both logos
         ' sit at the same spot, so exactly one must stay visible.

@@ -4,7 +4,7 @@
 Public NotInheritable Class frmSplashScreen
 
     ' Si attiva quando il form viene mostrato per la prima volta...
-    Private Sub frmSplashScreen_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmSplashScreen_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Fa sì che lo SplashScreen venga disegnato prima di aprire il form successivo
         Me.Refresh()
         ' Shown fires once per form, so the next window opens once, after the logo is painted.

@@ -41,10 +41,10 @@ Partial Public Class frmTrasmetti
                 If LineARM.Substring(7, 2) = "03" Or LineARM.Substring(7, 2) = "05" Then Return True
 
                 Dim Ls As String
-                ' Flg_Retry is declared above the label, so it survives each GoTo. One counter
+                ' Num_Retry is declared above the label, so it survives each GoTo. One counter
                 ' bounds both the single command retry and the NAK retries (while it is at most
                 ' 19).
-                Dim Flg_Retry As Integer
+                Dim Num_Retry As Integer
 
 lbParatsxARM:
 
@@ -62,7 +62,7 @@ lbParatsxARM:
                     K += 1
                     ' The shown attempt number continues across restarts, so the second round
                     ' shows 6 to 10.
-                    LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Flg_Retry * 5 + K).ToString
+                    LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Num_Retry * 5 + K).ToString
 
                     Thread.Sleep(10)
                 Loop While K <= 4
@@ -74,8 +74,8 @@ lbParatsxARM:
                 If K > 4 Then
                     ' STM_100 with a non-negative id gets one extra round of five attempts; any
                     ' other case fails at once with code 10.
-                    If Micro = "STM_100" And Flg_Retry < 1 And id >= 0 Then
-                        Flg_Retry += 1
+                    If Micro = "STM_100" And Num_Retry < 1 And id >= 0 Then
+                        Num_Retry += 1
                         GoTo lbParatsxARM
                     Else
                         ErrorSTM = 10
@@ -114,8 +114,8 @@ lbParatsxARM:
                 If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
                     ' A retry restarts from the command and resends the whole line. It needs
                     ' STM_100 and an id above 5.
-                    If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                        Flg_Retry += 1
+                    If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                        Num_Retry += 1
                         GoTo lbParatsxARM
                     Else
                         ErrorSTM = 11
@@ -151,8 +151,8 @@ lbParatsxARM:
                 If FlgAnnulla Then Return False
 
                 If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
-                    If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                        Flg_Retry += 1
+                    If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                        Num_Retry += 1
                         GoTo lbParatsxARM
                     Else
                         ErrorSTM = 12
@@ -172,7 +172,7 @@ lbParatsxARM:
 
     Public Function LoadLineS19ARM(ByVal LineARM As String, ByVal id As Long) As Boolean
 
-        Dim Flg_Retry As Integer
+        Dim Num_Retry As Integer
 
 lbParatsxARM:
 
@@ -184,7 +184,7 @@ lbParatsxARM:
             If Tx_2_Char(&H31, &HCE, Micro <> "STM_100") Then Exit Do
 
             I += 1
-            LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Flg_Retry * 5 + I).ToString
+            LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Num_Retry * 5 + I).ToString
 
             Thread.Sleep(10)
         Loop While I <= 4
@@ -192,8 +192,8 @@ lbParatsxARM:
         If FlgAnnulla Then Return False
 
         If I > 4 Then
-            If Micro = "STM_100" And Flg_Retry < 1 And id >= 0 Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry < 1 And id >= 0 Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 1
@@ -225,8 +225,8 @@ lbParatsxARM:
         If FlgAnnulla Then Return False
 
         If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
-            If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 2
@@ -262,8 +262,8 @@ lbParatsxARM:
         If FlgAnnulla Then Return False
 
         If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
-            If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 3
@@ -282,19 +282,19 @@ lbParatsxARM:
 
     Public Function LoadLineS20ARM(ByVal LineARM As String, ByVal id As Long) As Boolean
 
-        Dim Flg_Retry As Integer
+        Dim Num_Retry As Integer
 
 lbParatsxARM:
 
         ErrorSTM = 0
-        Dim cTrame_S9 As Byte()
+        Dim cTrame_S2 As Byte()
         Dim Risp As String
         Dim I As Integer = 0
         Do
             If Tx_2_Char(&H31, &HCE, Micro <> "STM_100") Then Exit Do
 
             I += 1
-            LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Flg_Retry * 5 + I).ToString
+            LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Num_Retry * 5 + I).ToString
 
             Thread.Sleep(10)
         Loop While I <= 4
@@ -302,8 +302,8 @@ lbParatsxARM:
         If FlgAnnulla Then Return False
 
         If I > 4 Then
-            If Micro = "STM_100" And Flg_Retry < 1 And id >= 0 Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry < 1 And id >= 0 Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 4
@@ -312,30 +312,30 @@ lbParatsxARM:
         End If
 
         ' The 24-bit S2 address from offset 4 is padded with one leading zero byte.
-        ReDim cTrame_S9(4)
-        cTrame_S9(0) = 0
-        cTrame_S9(1) = Convert.ToByte(LineARM.Substring(4, 2), 16)
-        cTrame_S9(2) = Convert.ToByte(LineARM.Substring(6, 2), 16)
-        cTrame_S9(3) = Convert.ToByte(LineARM.Substring(8, 2), 16)
-        cTrame_S9(4) = CalcCheckSumARM(0, cTrame_S9)
+        ReDim cTrame_S2(4)
+        cTrame_S2(0) = 0
+        cTrame_S2(1) = Convert.ToByte(LineARM.Substring(4, 2), 16)
+        cTrame_S2(2) = Convert.ToByte(LineARM.Substring(6, 2), 16)
+        cTrame_S2(3) = Convert.ToByte(LineARM.Substring(8, 2), 16)
+        cTrame_S2(4) = CalcCheckSumARM(0, cTrame_S2)
 
         'Invia la linea Hex sulla COM....
         'Send Hex line S19 by COM port...
         If (CInt(Delay_STM) > 0) Then
-            For ii = 0 To cTrame_S9.Count - 1
-                Variabili_Costanti.ComRS232.Write(cTrame_S9, ii, 1)
+            For ii = 0 To cTrame_S2.Count - 1
+                Variabili_Costanti.ComRS232.Write(cTrame_S2, ii, 1)
                 Thread.Sleep(Delay_STM)
             Next
         Else
-            Variabili_Costanti.ComRS232.Write(cTrame_S9, 0, cTrame_S9.Count)
+            Variabili_Costanti.ComRS232.Write(cTrame_S2, 0, cTrame_S2.Count)
         End If
 
         Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
         If FlgAnnulla Then Return False
 
         If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
-            If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 5
@@ -345,33 +345,33 @@ lbParatsxARM:
 
         ' The count covers 3 address bytes and the checksum, so count - 5 is the data count minus
         ' one. Data starts at offset 10.
-        cTrame_S9(0) = Convert.ToByte(LineARM.Substring(2, 2), 16) - 5
+        cTrame_S2(0) = Convert.ToByte(LineARM.Substring(2, 2), 16) - 5
 
         For J = 0 To Convert.ToInt32(LineARM.Substring(2, 2), 16) - 5
-            Array.Resize(cTrame_S9, J + 2)
-            cTrame_S9(J + 1) = Convert.ToByte(LineARM.Substring(10 + J * 2, 2), 16)
+            Array.Resize(cTrame_S2, J + 2)
+            cTrame_S2(J + 1) = Convert.ToByte(LineARM.Substring(10 + J * 2, 2), 16)
         Next
 
-        Array.Resize(cTrame_S9, cTrame_S9.Count + 1)
-        cTrame_S9(cTrame_S9.Count - 1) = CalcCheckSumARM(0, cTrame_S9)
+        Array.Resize(cTrame_S2, cTrame_S2.Count + 1)
+        cTrame_S2(cTrame_S2.Count - 1) = CalcCheckSumARM(0, cTrame_S2)
 
         'Invia la linea Hex sulla COM....
         'Send Hex line S19 by COM port...
         If (CInt(Delay_STM) > 0) Then
-            For ii = 0 To cTrame_S9.Count - 1
-                Variabili_Costanti.ComRS232.Write(cTrame_S9, ii, 1)
+            For ii = 0 To cTrame_S2.Count - 1
+                Variabili_Costanti.ComRS232.Write(cTrame_S2, ii, 1)
                 Thread.Sleep(Delay_STM)
             Next
         Else
-            Variabili_Costanti.ComRS232.Write(cTrame_S9, 0, cTrame_S9.Count)
+            Variabili_Costanti.ComRS232.Write(cTrame_S2, 0, cTrame_S2.Count)
         End If
 
         Risp = AttesaRS232Stringa(Convert.ToChar(STM_ACK), True, TimeOutTx)
         If FlgAnnulla Then Return False
 
         If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
-            If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 6
@@ -389,7 +389,7 @@ lbParatsxARM:
 
     Public Function LoadLineS30ARM(ByVal LineARM As String, ByVal id As Long) As Boolean
 
-        Dim Flg_Retry As Integer
+        Dim Num_Retry As Integer
 
 lbParatsxARM:
 
@@ -401,7 +401,7 @@ lbParatsxARM:
             If Tx_2_Char(&H31, &HCE, Micro <> "STM_100") Then Exit Do
 
             I += 1
-            LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Flg_Retry * 5 + I).ToString
+            LabelStato = Variabili_Costanti.ResourcesLang(322) & " " & Variabili_Costanti.ResourcesLang(314) & " " & (Num_Retry * 5 + I).ToString
 
             Thread.Sleep(1)
         Loop While I <= 4
@@ -409,8 +409,8 @@ lbParatsxARM:
         If FlgAnnulla Then Return False
 
         If I > 4 Then
-            If Micro = "STM_100" And Flg_Retry < 1 And id >= 0 Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry < 1 And id >= 0 Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 7
@@ -442,8 +442,8 @@ lbParatsxARM:
 
         ' The reply must hold an ACK, so a timeout fails as well as a NAK.
         If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
-            If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 8
@@ -478,8 +478,8 @@ lbParatsxARM:
         If FlgAnnulla Then Return False
 
         If Not Risp.Contains(Convert.ToChar(STM_ACK)) Then
-            If Micro = "STM_100" And Flg_Retry <= 19 And id > 5L Then
-                Flg_Retry += 1
+            If Micro = "STM_100" And Num_Retry <= 19 And id > 5L Then
+                Num_Retry += 1
                 GoTo lbParatsxARM
             Else
                 ErrorSTM = 9

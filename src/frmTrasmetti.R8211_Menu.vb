@@ -91,9 +91,8 @@ Partial Public Class frmTrasmetti
 
         LabelStato = ResourcesLang(307)
 
-        ' The loop bound is inclusive, so STM_NAK + 1 zero characters are sent before the
-        ' handshake.
-        For i As Integer = 0 To STM_NAK
+        ' 32 zero characters are sent before the handshake.
+        For i As Integer = 0 To 31
             ComRS232.Write(Convert.ToChar(0))
         Next
 
@@ -164,9 +163,9 @@ Partial Public Class frmTrasmetti
         Dim HB3 As String = Addr_R8.Substring(4, 2)
 
         ComRS232.Write(Convert.ToChar(245))
-        ComRS232.Write(Convert.ToChar(convert.ToInt32(HB3, 16)))
-        ComRS232.Write(Convert.ToChar(convert.ToInt32(HB2, 16)))
-        ComRS232.Write(Convert.ToChar(convert.ToInt32(HB1, 16)))
+        ComRS232.Write(Convert.ToChar(Convert.ToInt32(HB3, 16)))
+        ComRS232.Write(Convert.ToChar(Convert.ToInt32(HB2, 16)))
+        ComRS232.Write(Convert.ToChar(Convert.ToInt32(HB1, 16)))
 
         ' The 7 written here comes just before the seven ID bytes and matches their count.
         ComRS232.Write(Convert.ToChar(7))
@@ -192,7 +191,7 @@ Partial Public Class frmTrasmetti
     Public Function R8_Erase_Flash() As Boolean
 
         Dim sRX As String = String.Empty
-        Dim FlgOk As Boolean = False
+        Dim EraseOK As Boolean = False
 
         ' Stale input is discarded first, so only the reply to this erase command can satisfy the
         ' check below.
@@ -211,13 +210,13 @@ Partial Public Class frmTrasmetti
                 ' The limit is checked before waiting, so at most ERASE_TIME - 1 replies are
                 ' awaited. The loop bound of 51 caps this whatever ERASE_TIME is.
                 If i >= ERASE_TIME Then
-                    FlgOk = False
+                    EraseOK = False
                     Exit For
                 End If
                 sRX = AttesaRS232Stringa(Chr(LOAD_LEN), True, TimeOutTx)
 
                 If sRX.Contains(Chr(LOAD_LEN)) Then
-                    FlgOk = True
+                    EraseOK = True
                     Exit For
                 Else
                     LabelStato = ResourcesLang(410) & " " & i.ToString & " sec."
@@ -230,7 +229,7 @@ Partial Public Class frmTrasmetti
 
         Next
         
-        Return FlgOk
+        Return EraseOK
 
     End Function
     
@@ -252,9 +251,7 @@ Partial Public Class frmTrasmetti
 
     Public Function LoadFileS20R8(ByVal NomeFileTx As String) As Boolean
 
-        ' VB names are case-insensitive, so Valbytetx, ValByteTX and ValByteTx are the same
-        ' progress counter.
-        Valbytetx = 0
+        ValByteTX = 0
         ValByteTotali = 0
 
         'CONTROLLO "FILE-PATH"
@@ -281,11 +278,11 @@ Partial Public Class frmTrasmetti
 
             ' The counter holds the start offset of the packet just sent. The final assignment
             ' below brings it to 100%.
-            ValByteTx = (i - pMinAddr)
+            ValByteTX = (i - pMinAddr)
 
         Next
 
-        ValByteTx = ValByteTotali
+        ValByteTX = ValByteTotali
 
 
         ' This wait before reporting success is part of the load sequence.
@@ -477,9 +474,9 @@ Partial Public Class frmTrasmetti
     ''' in the same order as the click handlers below.
     ''' </summary>
     Private Sub UpdateCollapsedSizing(ByVal FlgOffice2010Blue As Boolean, ByVal FlgOffice2010Silver As Boolean, _
-                                      ByVal FlgOffice2010Black As Boolean, ByVal FlgpSarkleOrange As Boolean, _
-                                      ByVal FlgpSarklePurple As Boolean, ByVal FlgpSarkleBlue As Boolean, _
-                                      ByVal FlgProfessionalSystem As Boolean, ByVal FlgCustom As Boolean, _
+                                      ByVal FlgOffice2010Black As Boolean, ByVal FlgSparkleOrange As Boolean, _
+                                      ByVal FlgSparklePurple As Boolean, ByVal FlgSparkleBlue As Boolean, _
+                                      ByVal FlgProfessionalSystem As Boolean, ByVal FlgProfessionalOffice2003 As Boolean, _
                                       ByVal IdTema As Integer)
 
         'Office 2010
@@ -487,12 +484,12 @@ Partial Public Class frmTrasmetti
         tsmTemaOffice2010Silver.Checked = FlgOffice2010Silver
         tsmTemaOffice2010Black.Checked = FlgOffice2010Black
 
-        tsmTemaSparkleOrange.Checked = FlgpSarkleOrange
-        tsmTemaSparklePurple.Checked = FlgpSarklePurple
-        tsmTemaSparkleBlue.Checked = FlgpSarkleBlue
+        tsmTemaSparkleOrange.Checked = FlgSparkleOrange
+        tsmTemaSparklePurple.Checked = FlgSparklePurple
+        tsmTemaSparkleBlue.Checked = FlgSparkleBlue
 
         tsmTemaProfessionalSystem.Checked = FlgProfessionalSystem
-        tsmTemaProfessionalOffice2003.Checked = FlgCustom
+        tsmTemaProfessionalOffice2003.Checked = FlgProfessionalOffice2003
 
         'Salvo il tema
         My.Settings.Tema = IdTema

@@ -716,19 +716,19 @@ LabelOK:
     End Function
 
     Function LoadFileARM() As Boolean
-        Dim LoadFileS19 As New System.IO.StreamReader(NomeFileBoot, System.Text.Encoding.UTF8)
+        Dim fs As New System.IO.StreamReader(NomeFileBoot, System.Text.Encoding.UTF8)
         Dim A_ElencoStringheS19 As New List(Of String)
         pMinAddr = 0
         pMaxAddr = 0
 
         'Legge Tutto il File
-        Do Until LoadFileS19.EndOfStream
+        Do Until fs.EndOfStream
             ' pMaxAddr counts file lines, not addresses. Progress is reported in lines through
             ' ValByteTX and ValByteTotali.
             pMaxAddr += 1
-            A_ElencoStringheS19.Add(LoadFileS19.ReadLine)
+            A_ElencoStringheS19.Add(fs.ReadLine)
         Loop
-        LoadFileS19.Close()
+        fs.Close()
 
         ValByteTotali = pMaxAddr
         ValByteTX = 0

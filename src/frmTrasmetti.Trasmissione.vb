@@ -516,8 +516,7 @@ Partial Public Class frmTrasmetti
     Public Function AttesaRS232Stringa(ByVal CheckRisp As String, ByVal FlgMessage As Boolean, ByVal TimeOutAttesa As Integer) As String
 
         Dim Check As String = String.Empty
-        Dim a As Long
-        a = Now.Ticks
+        Dim StartTime As Long = Now.Ticks
 
         Try
 
@@ -529,7 +528,7 @@ Partial Public Class frmTrasmetti
 
                 If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
 
-            Loop While (Now.Ticks - a < TimeOutAttesa * 10000) AndAlso Not Check.Contains(CheckRisp)
+            Loop While (Now.Ticks - StartTime < TimeOutAttesa * 10000) AndAlso Not Check.Contains(CheckRisp)
 
         Catch ex As Exception
             If FlgMessage Then
@@ -551,8 +550,7 @@ Partial Public Class frmTrasmetti
     Public Function AttesaRS232Integer(ByVal CheckRisp As Integer, ByVal FlgMessage As Boolean, ByVal TimeOutAttesa As Integer) As String
 
         Dim Check As String = String.Empty
-        Dim a As Long
-        a = Now.Ticks
+        Dim StartTime As Long = Now.Ticks
 
         Try
 
@@ -568,7 +566,7 @@ Partial Public Class frmTrasmetti
                     End If
                 Next
                 If FlgAnnulla Then Throw New ApplicationException(ResourcesLang(RS.ANNULLATO)) 'Operazione Annullata dall''utente'
-            Loop While ((Now.Ticks - a < TimeOutAttesa * 10000) AndAlso ((Check.Length <= 0) OrElse (Asc(Check.Substring(0, 1)) <> CheckRisp)))
+            Loop While ((Now.Ticks - StartTime < TimeOutAttesa * 10000) AndAlso ((Check.Length <= 0) OrElse (Asc(Check.Substring(0, 1)) <> CheckRisp)))
 
         Catch ex As Exception
             If FlgMessage Then

@@ -120,7 +120,7 @@ Partial Public Class frmTrasmetti
   Private FlgTxPages As Boolean   ' flag Trasmissione PAGES in corso
   Private FlgTxPLC As Boolean     ' flag Trasmissione PLC in corso
   ''' <summary>
-  ''' Int32 despite the Flg prefix, so it holds a count rather than a true/false state.
+  ''' The path a transfer takes: 0 the boot update, 1 the system update (M91, R8211).
   ''' </summary>
   Private FlgTx As Int32          ' contatore mesaggi rx
   Private DatiCOM As String       ' dati ricevuti dalla COM
