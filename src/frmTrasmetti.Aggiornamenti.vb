@@ -46,12 +46,12 @@ Partial Public Class frmTrasmetti
         tscIcone.SelectedIndex = Icone
 
         If Not FlgAvvio Then
-            Dim Protezione As Integer = cmbProtezioneSTM.SelectedIndex
+            Dim Scelta As Integer = cmbProtezioneSTM.SelectedIndex
             Dim Voci() As String = VociProtezione()
             For i As Integer = 0 To Voci.Length - 1
                 cmbProtezioneSTM.Items(i) = Voci(i)
             Next
-            cmbProtezioneSTM.SelectedIndex = Protezione
+            cmbProtezioneSTM.SelectedIndex = Scelta
             lblNo.Text = "2 = " & ResourcesLang(1124)
         End If
 
